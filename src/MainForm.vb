@@ -147,7 +147,7 @@ Public Class MainForm
             iX = 0
             While userArray(iX).ToString <> ""
 
-                UsersBox.Items.Add(userArray(iX))
+                Dim iPos As Integer = UsersBox.Items.Add(userArray(iX))
 
                 ' process previously saved checked list
                 If checkedUsers(0) IsNot Nothing Then
@@ -155,7 +155,7 @@ Public Class MainForm
                         If checkedUsers(iY) = "" Then
                             Exit For
                         ElseIf userArray(iX).ToString = checkedUsers(iY).ToString Then
-                            UsersBox.SetItemCheckState(iX, 1)
+                            UsersBox.SetItemCheckState(iPos, 1)
                         End If
                     Next
                 End If
@@ -289,44 +289,58 @@ Public Class MainForm
 
     Private Sub DoRead(ByVal ar As IAsyncResult)
 
-        If Not connected Then
-            ConnectToServer()
-        End If
+        ' a connection closed on purpose ends the pending read: end quietly
+        If Not connected Then Return
 
         Try
             Dim toread As Integer = MainForm.client.GetStream.EndRead(ar)
 
             If toread < 1 Then
-                connected = False
+                ConnectionLost("The connection to the server was lost")
                 Return
             End If
 
             Dim line As String = System.Text.Encoding.ASCII.GetString(readBuffer, 0, toread - 2)
 
             ProcessCommands(line)
+            If Not connected Then Return
 
             ' start a new read
             MainForm.client.GetStream.BeginRead(readBuffer, 0, READ_BUFFER_SIZE, New AsyncCallback(AddressOf Me.DoRead), Nothing)
         Catch excp As Exception
-            connected = False
-            MsgBox(excp.ToString, MsgBoxStyle.Information, "Torrador Chat")
+            If connected Then ConnectionLost(excp.ToString)
         End Try
 
     End Sub 'DoRead
+
+    ' the connection is lost while logged in: do what Settings chose "If Connection Is Lost"
+    Private Sub ConnectionLost(ByVal reason As String)
+        connected = False
+        lastError = reason
+        MainForm.client.Close()
+        Select Case errorHandling
+            Case 0, 2
+                MsgBox(lastError, MsgBoxStyle.Information, "Torrador Chat")
+            Case 3
+                End
+            Case 4
+            Case Else
+                ConnectToServer()
+        End Select
+    End Sub 'ConnectionLost
 
     Private Sub ConnectToServer()
 
         Try
             MainForm.client = New TcpClient(MainForm.IPAddress, MainForm.port)
+            connected = True
+            UsersBox.Items.Clear()
             MainForm.client.GetStream.BeginRead(Me.readBuffer, 0, READ_BUFFER_SIZE, New AsyncCallback(AddressOf Me.DoRead), Nothing)
 
             'send initial data to the server
             Dim tmpwriter As New StreamWriter(MainForm.client.GetStream())
             tmpwriter.Write("login " & LoginBox.Text & ":" & PasswordBox.Text)
             tmpwriter.Flush()
-
-            connected = True
-            UsersBox.Items.Clear()
         Catch excp As Exception
             connected = False
             MsgBox(excp.Message, MsgBoxStyle.Exclamation, "Torrador Chat")
@@ -381,6 +395,7 @@ Public Class MainForm
         If Not MainForm.connected Then Return
 
         Try
+            connected = False
             ' send logout command to the server
             Dim tmpwriter As New StreamWriter(MainForm.client.GetStream)
             tmpwriter.Write("logout " & LoginBox.Text)
@@ -392,18 +407,17 @@ Public Class MainForm
             MainForm.client.Close()
             UsersBox.Items.Clear()
             UsersBox.Items.Add("You're not logged in")
-            connected = False
 
             If SaveLoginBox.CheckState = 1 Then
                 SaveSetting("Torrador Chat", "settings", "Login", LoginBox.Text)
                 SaveSetting("Torrador Chat", "settings", "Password", PasswordBox.Text)
                 SaveSetting("Torrador Chat", "settings", "savelogin", SaveLoginBox.CheckState)
-                SaveSetting("Torrador Chat", "settings", "Autologin", AutoLoginBox.CheckState)
+                SaveSetting("Torrador Chat", "settings", "AutoLogin", AutoLoginBox.CheckState)
             Else
                 SaveSetting("Torrador Chat", "settings", "Login", "")
                 SaveSetting("Torrador Chat", "settings", "Password", "")
                 SaveSetting("Torrador Chat", "settings", "savelogin", SaveLoginBox.CheckState)
-                SaveSetting("Torrador Chat", "settings", "Autologin", 0)
+                SaveSetting("Torrador Chat", "settings", "AutoLogin", 0)
             End If
         Catch excp As Exception
         End Try

@@ -122,6 +122,8 @@ Public Class Settings
             PortBox.Focus()
             Exit Sub
         End If
+        ' A port that is no Int16, such as 70000 or "abc", throws here, before anything is stored or changed.
+        Dim newPort As Int16 = Int16.Parse(PortBox.Text)
 
         ' With no box checked, errorHandling keeps its earlier value. The codes 1 to 4 must match
         ' the ones read in the constructor.
@@ -149,10 +151,9 @@ Public Class Settings
         SaveSetting("Torrador Chat", "settings", "ErrorHandling", CStr(MainForm.errorHandling))
         SaveSetting("Torrador Chat", "settings", "ShowFlash", CStr(MainForm.showFlash))
 
-        ' These are set after the values are stored, so the running client picks up the new
-        ' address and port.
+        ' The running client picks up the new address and port.
         MainForm.IPAddress = IPBox.Text
-        MainForm.port = Int16.Parse(PortBox.Text)
+        MainForm.port = newPort
 
         MsgBox("SETTINGS SAVED", MsgBoxStyle.Information, "Torrador Remote Print v1.0")
 
