@@ -2,6 +2,13 @@
 Public Class ChatTests
     Inherits ChatTest
 
+    ' bob logs in after alice
+    Private Function BobJoins() As Peer
+        Dim bob As New Peer(Port, "bob:builder")
+        Assert.True(WaitFor(Function() Users() = "alice,bob"), Users())
+        Return bob
+    End Function
+
     <Fact>
     Public Sub LoginFillsTheUsersListAndCheckedUsersStayCheckedAcrossUpdates()
         Using zed As New Peer(Port, "zed:zebra")
@@ -44,8 +51,7 @@ Public Class ChatTests
     <Fact>
     Public Sub SendAndEnterGoToTheCheckedUsers()
         OpenAndLogIn()
-        Using bob As New Peer(Port, "bob:builder")
-            Assert.True(WaitFor(Function() Users() = "alice,bob"), Users())
+        Using bob As Peer = BobJoins()
             Dim message As TextBox = Find(Of TextBox)("OutMessageBox")
             OnUi(Sub() message.Text = "hello bob")
             Post(Sub() Find(Of Button)("SendButton").PerformClick())
@@ -73,8 +79,7 @@ Public Class ChatTests
     <Fact>
     Public Sub ReceivedMessageIsShown()
         OpenAndLogIn()
-        Using bob As New Peer(Port, "bob:builder")
-            Assert.True(WaitFor(Function() Users() = "alice,bob"), Users())
+        Using bob As Peer = BobJoins()
             bob.Send("to alice, good morning alice" & vbCrLf)
             Assert.True(WaitFor(Function() OnUi(Function() Find(Of RichTextBox)("InMessageBox").Text).Contains("bob: good morning alice")))
             ' the window flashes, with no error box
@@ -88,8 +93,7 @@ Public Class ChatTests
         OnUi(Sub() Find(Of CheckBox)("SaveLoginBox").Checked = True)
         LogIn()
         Assert.True(WaitFor(Function() Users() = "alice"), Users())
-        Using bob As New Peer(Port, "bob:builder")
-            Assert.True(WaitFor(Function() Users() = "alice,bob"), Users())
+        Using bob As Peer = BobJoins()
             OnUi(Sub() Find(Of Button)("LogoutButton").PerformClick())
             Assert.True(bob.Got("users bob," & vbCrLf))
             Assert.Equal("You're not logged in", Users())
@@ -142,8 +146,7 @@ Public Class ChatTests
     <Fact>
     Public Sub ClosingTheWindowLogsOut()
         OpenAndLogIn()
-        Using bob As New Peer(Port, "bob:builder")
-            Assert.True(WaitFor(Function() Users() = "alice,bob"), Users())
+        Using bob As Peer = BobJoins()
             OnUi(Sub() Form.Close())
             Assert.True(bob.Got("users bob," & vbCrLf))
             Assert.False(MainForm.connected)
