@@ -32,12 +32,14 @@ Public Class MainForm
     ' ip address of the Torrador Chat Server that we communicate with
     Public Shared IPAddress As String = ""
     Public Shared checkedUsers() As String
-    Public Shared port As Int16
+    Public Shared port As Integer
 
     Public Shared lastError As String = ""
     ' the buffer we will use to read from the socket
     Private Const READ_BUFFER_SIZE As Integer = 4096
     Private readBuffer(READ_BUFFER_SIZE) As Byte
+    ' what has been read from the server and not yet processed: each message ends with CR LF
+    Private readText As String = ""
 
     Public Shared client As New TcpClient
     Public Shared connected As Boolean = False
@@ -88,6 +90,8 @@ Public Class MainForm
         AddHandler miMenuItem5.Click, AddressOf AboutMenu_Click
 
         Me.Menu = MainMenu1
+        ' the reads from the server are handed to the window's thread, which needs its handle before an automatic login
+        CreateHandle()
 
         If GetSetting("Torrador Chat", "settings", "IPAddress").ToString <> "" Then
             IPAddress = GetSetting("Torrador Chat", "settings", "IPAddress")
@@ -96,14 +100,14 @@ Public Class MainForm
             errorHandling = Int16.Parse(GetSetting("Torrador Chat", "settings", "ErrorHandling"))
         End If
         If GetSetting("Torrador Chat", "settings", "Port").ToString <> "" Then
-            port = Int16.Parse(GetSetting("Torrador Chat", "settings", "Port"))
+            port = Integer.Parse(GetSetting("Torrador Chat", "settings", "Port"))
         End If
         If GetSetting("Torrador Chat", "settings", "Login").ToString <> "" Then
             LoginBox.Text = GetSetting("Torrador Chat", "settings", "Login")
         End If
 
         If GetSetting("Torrador Chat", "settings", "Password").ToString <> "" Then
-            PasswordBox.Text = GetSetting("Torrador Chat", "settings", "Password")
+            PasswordBox.Text = UnprotectPassword(GetSetting("Torrador Chat", "settings", "Password"))
             LoginButton.Focus()
         End If
 
@@ -134,6 +138,7 @@ Public Class MainForm
             ' used to remember what users were checked before
             ' we clear the users listbox and add the updated users list
 
+            Array.Clear(checkedUsers, 0, checkedUsers.Length)
             For iX = 0 To UsersBox.CheckedItems.Count - 1
                 checkedUsers(iX) = UsersBox.CheckedItems(iX).ToString
             Next
@@ -295,20 +300,28 @@ Public Class MainForm
         Try
             Dim toread As Integer = MainForm.client.GetStream.EndRead(ar)
 
+            ' the window's controls are used on the thread that made them, not on this one
             If toread < 1 Then
-                ConnectionLost("The connection to the server was lost")
+                Me.Invoke(New Action(Of String)(AddressOf ConnectionLost), "The connection to the server was lost")
                 Return
             End If
 
-            Dim line As String = System.Text.Encoding.ASCII.GetString(readBuffer, 0, toread - 2)
+            ' a read may hold part of a message, or several
+            readText = readText & System.Text.Encoding.ASCII.GetString(readBuffer, 0, toread)
+            Dim iEnd As Integer = readText.IndexOf(vbCrLf)
+            While iEnd >= 0
+                Dim line As String = readText.Substring(0, iEnd)
+                readText = readText.Substring(iEnd + 2)
 
-            ProcessCommands(line)
-            If Not connected Then Return
+                Me.Invoke(New Action(Of String)(AddressOf ProcessCommands), line)
+                If Not connected Then Return
+                iEnd = readText.IndexOf(vbCrLf)
+            End While
 
             ' start a new read
             MainForm.client.GetStream.BeginRead(readBuffer, 0, READ_BUFFER_SIZE, New AsyncCallback(AddressOf Me.DoRead), Nothing)
         Catch excp As Exception
-            If connected Then ConnectionLost(excp.ToString)
+            If connected Then Me.Invoke(New Action(Of String)(AddressOf ConnectionLost), excp.ToString)
         End Try
 
     End Sub 'DoRead
@@ -335,6 +348,7 @@ Public Class MainForm
             MainForm.client = New TcpClient(MainForm.IPAddress, MainForm.port)
             connected = True
             UsersBox.Items.Clear()
+            readText = ""
             MainForm.client.GetStream.BeginRead(Me.readBuffer, 0, READ_BUFFER_SIZE, New AsyncCallback(AddressOf Me.DoRead), Nothing)
 
             'send initial data to the server
@@ -361,6 +375,19 @@ Public Class MainForm
 
     End Sub 'SendData
 
+    ' the saved password is kept encrypted for the current user; one saved plain before that is read as it is
+    Private Shared Function ProtectPassword(ByVal password As String) As String
+        Return Convert.ToBase64String(ProtectedData.Protect(System.Text.Encoding.UTF8.GetBytes(password), Nothing, DataProtectionScope.CurrentUser))
+    End Function
+
+    Private Shared Function UnprotectPassword(ByVal saved As String) As String
+        Try
+            Return System.Text.Encoding.UTF8.GetString(ProtectedData.Unprotect(Convert.FromBase64String(saved), Nothing, DataProtectionScope.CurrentUser))
+        Catch excp As Exception
+            Return saved
+        End Try
+    End Function
+
     Private Sub LogIn()
         Try
             ' if they typed a password and username, try to connect
@@ -373,7 +400,7 @@ Public Class MainForm
 
             If SaveLoginBox.CheckState = 1 Then
                 SaveSetting("Torrador Chat", "settings", "Login", LoginBox.Text)
-                SaveSetting("Torrador Chat", "settings", "Password", PasswordBox.Text)
+                SaveSetting("Torrador Chat", "settings", "Password", ProtectPassword(PasswordBox.Text))
                 SaveSetting("Torrador Chat", "settings", "savelogin", SaveLoginBox.CheckState)
                 SaveSetting("Torrador Chat", "settings", "AutoLogin", AutoLoginBox.CheckState)
             Else
@@ -410,7 +437,7 @@ Public Class MainForm
 
             If SaveLoginBox.CheckState = 1 Then
                 SaveSetting("Torrador Chat", "settings", "Login", LoginBox.Text)
-                SaveSetting("Torrador Chat", "settings", "Password", PasswordBox.Text)
+                SaveSetting("Torrador Chat", "settings", "Password", ProtectPassword(PasswordBox.Text))
                 SaveSetting("Torrador Chat", "settings", "savelogin", SaveLoginBox.CheckState)
                 SaveSetting("Torrador Chat", "settings", "AutoLogin", AutoLoginBox.CheckState)
             Else

@@ -111,19 +111,18 @@ Public Class Settings
         End If
     End Sub
     Private Sub SaveSettings()
-        ' An empty field stops the save before anything is stored or changed.
+        ' An empty field, or a port that is no number, stops the save before anything is stored or changed.
+        Dim newPort As Integer
         If IPBox.Text = "" Then
             MsgBox("YOU MUST ENTER AN IP ADDRESS!", MsgBoxStyle.Exclamation, "Torrador Chat")
             IPBox.Focus()
             Exit Sub
         End If
-        If PortBox.Text = "" Then
+        If Not Integer.TryParse(PortBox.Text, newPort) Then
             MsgBox("YOU MUST ENTER A PORT!", MsgBoxStyle.Exclamation, "Torrador Chat")
             PortBox.Focus()
             Exit Sub
         End If
-        ' A port that is no Int16, such as 70000 or "abc", throws here, before anything is stored or changed.
-        Dim newPort As Int16 = Int16.Parse(PortBox.Text)
 
         ' With no box checked, errorHandling keeps its earlier value. The codes 1 to 4 must match
         ' the ones read in the constructor.

@@ -15,6 +15,8 @@ Public MustInherit Class ChatTest
         ' Mono keeps the user's settings under ~/.mono/registry: point its user store elsewhere
         Type.GetType("Microsoft.Win32.KeyHandler").GetField("user_store", BindingFlags.NonPublic Or BindingFlags.Static) _
             .SetValue(Nothing, Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()))
+        ' a control used from another thread than its own throws, as under a debugger on Windows
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim ready As New ManualResetEvent(False)
         Dim created As New Control()
         Dim ui As New Thread(Sub()
@@ -30,10 +32,10 @@ Public MustInherit Class ChatTest
     End Sub
 
     Protected Sub New()
-        ' the client keeps the port as Int16
+        ' a port above 32767, above the range of outgoing connections too
         Dim random As New Random()
         Do
-            Port = random.Next(20000, 32767)
+            Port = random.Next(61000, 65536)
             Server = New Stubs.ChatServer("127.0.0.1", Port, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "accounts.txt"))
             Try
                 Server.Start()
@@ -146,12 +148,23 @@ Public MustInherit Class ChatTest
         Return OnUi(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(open) open.GetType.Name = "MessageBoxForm"))
     End Function
 
+    ' a plain server on the test's port in place of the stand-in takes alice's login
+    Protected Shared Function Accept(ByVal listener As TcpListener) As TcpClient
+        Assert.True(WaitFor(AddressOf listener.Pending))
+        Dim client As TcpClient = listener.AcceptTcpClient()
+        Dim buffer(99) As Byte
+        client.GetStream.ReadTimeout = 10000
+        Dim count As Integer = client.GetStream.Read(buffer, 0, buffer.Length)
+        Assert.Equal("login alice:wonderland", Encoding.ASCII.GetString(buffer, 0, count))
+        Return client
+    End Function
+
     ' waits for a message box, closes it and returns its text
     Protected Shared Function CloseMessageBox() As String
         Assert.True(WaitFor(Function() MessageBox() IsNot Nothing), "no message box")
         Dim box As Form = MessageBox()
         Dim text As String = CStr(box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
-        box.Invoke(New Action(AddressOf box.Close))
+        Assert.True(box.BeginInvoke(New Action(AddressOf box.Close)).AsyncWaitHandle.WaitOne(20000), "the message box does not close")
         WaitFor(Function() MessageBox() Is Nothing)
         Return text
     End Function

@@ -21,6 +21,14 @@ Public Class ChatTests
                 ' the server lists zed,alice,bob,carl, and the box sorts them
                 Using carl As New Peer(Port, "carl:sagan")
                     Assert.True(WaitFor(Function() Users() = "alice,*bob,carl,zed"), Users())
+                    ' one unchecked after an update stays unchecked in the next
+                    OnUi(Sub() Find(Of CheckedListBox)("UsersBox").SetItemChecked(2, True))
+                    zed.Dispose()
+                    Assert.True(WaitFor(Function() Users() = "alice,*bob,*carl"), Users())
+                    OnUi(Sub() Find(Of CheckedListBox)("UsersBox").SetItemChecked(2, False))
+                    Using zedAgain As New Peer(Port, "zed:zebra")
+                        Assert.True(WaitFor(Function() Users() = "alice,*bob,carl,zed"), Users())
+                    End Using
                 End Using
             End Using
         End Using
@@ -87,6 +95,28 @@ Public Class ChatTests
         End Using
     End Sub
 
+    ' each message ends with CR LF, however the reads split or join them
+    <Fact>
+    Public Sub MessagesSplitOrJoinedByTheReadsAreEachTaken()
+        Server.Stop()
+        Dim listener As New TcpListener(IPAddress.Loopback, Port)
+        listener.Start()
+        Open()
+        LogIn()
+        Using server As TcpClient = Accept(listener)
+            Dim send = Sub(text As String)
+                           Dim data As Byte() = Encoding.ASCII.GetBytes(text)
+                           server.GetStream.Write(data, 0, data.Length)
+                       End Sub
+            send("users alice,bob," & vbCrLf & "from bob good ")
+            Assert.True(WaitFor(Function() Users() = "alice,bob"), Users())
+            send("morning" & vbCrLf)
+            Assert.True(WaitFor(Function() OnUi(Function() Find(Of RichTextBox)("InMessageBox").Text).Contains("bob: good morning")))
+            Assert.Null(MessageBox())
+        End Using
+        listener.Stop()
+    End Sub
+
     <Fact>
     Public Sub LogoutLeavesAndSavesOrClearsTheLogin()
         Open()
@@ -97,7 +127,8 @@ Public Class ChatTests
             OnUi(Sub() Find(Of Button)("LogoutButton").PerformClick())
             Assert.True(bob.Got("users bob," & vbCrLf))
             Assert.Equal("You're not logged in", Users())
-            Assert.Equal({"alice", "wonderland", "1"}, {"Login", "Password", "savelogin"}.Select(Function(key) GetSetting("Torrador Chat", "settings", key)))
+            Assert.Equal({"alice", "1"}, {"Login", "savelogin"}.Select(Function(key) GetSetting("Torrador Chat", "settings", key)))
+            Assert.NotEqual("wonderland", GetSetting("Torrador Chat", "settings", "Password"))
             ' no error box, and no new login
             Assert.False(WaitFor(Function() MessageBox() IsNot Nothing OrElse Users() <> "You're not logged in", 1))
 

@@ -17,16 +17,6 @@ Public Class ConnectionLostTests
         Return listener
     End Function
 
-    Private Shared Function Accept(ByVal listener As TcpListener) As TcpClient
-        Assert.True(WaitFor(AddressOf listener.Pending))
-        Dim client As TcpClient = listener.AcceptTcpClient()
-        Dim buffer(99) As Byte
-        client.GetStream.ReadTimeout = 10000
-        Dim count As Integer = client.GetStream.Read(buffer, 0, buffer.Length)
-        Assert.Equal("login alice:wonderland", Encoding.ASCII.GetString(buffer, 0, count))
-        Return client
-    End Function
-
     <Fact>
     Public Sub RetryLogsInAgainWithTheSameLogin()
         Dim listener As TcpListener = LoseConnection(1)

@@ -4,7 +4,10 @@ Public Class WindowTests
 
     <Fact>
     Public Sub MainWindowOpensWithItsMenusAndStoredServer()
+        ' a password saved plain by an earlier version is read as it is
+        SaveSetting("Torrador Chat", "settings", "Password", "wonderland")
         Open()
+        Assert.Equal("wonderland", OnUi(Function() Find(Of TextBox)("PasswordBox").Text))
         Dim menus = Form.Menu.MenuItems.Cast(Of MenuItem)
         Assert.Equal({"&Options", "About", "Help"}, menus.Select(Function(item) item.Text))
         Assert.Equal({"&Settings", "&Exit"}, menus.First.MenuItems.Cast(Of MenuItem).Select(Function(item) item.Text))
@@ -31,15 +34,15 @@ Public Class WindowTests
 
         OnUi(Sub()
                  Find(Of TextBox)("IPBox", dialog).Text = "localhost"
-                 Find(Of TextBox)("PortBox", dialog).Text = "2345"
+                 Find(Of TextBox)("PortBox", dialog).Text = "40000"
                  Find(Of CheckBox)("NadaCheckBox", dialog).Checked = True
                  Find(Of CheckBox)("ShowMessageCheckBox", dialog).Checked = True
              End Sub)
         Post(Sub() Find(Of Button)("SaveButton", dialog).PerformClick())
         Assert.Equal("SETTINGS SAVED", CloseMessageBox())
-        Assert.Equal({"localhost", "2345", "4", "0"}, {"IPAddress", "Port", "ErrorHandling", "ShowFlash"}.Select(Function(key) GetSetting("Torrador Chat", "settings", key)))
+        Assert.Equal({"localhost", "40000", "4", "0"}, {"IPAddress", "Port", "ErrorHandling", "ShowFlash"}.Select(Function(key) GetSetting("Torrador Chat", "settings", key)))
         Assert.Equal("localhost", MainForm.IPAddress)
-        Assert.Equal(2345S, MainForm.port)
+        Assert.Equal(40000, MainForm.port)
     End Sub
 
     <Fact>
@@ -56,13 +59,10 @@ Public Class WindowTests
                         End Function
         Assert.Equal("YOU MUST ENTER AN IP ADDRESS!", tryToSave("", "2345"))
         Assert.Equal("YOU MUST ENTER A PORT!", tryToSave("localhost", ""))
-        ' a port that is no Int16 throws before anything is stored, so the program still starts
-        OnUi(Sub() Find(Of TextBox)("PortBox", dialog).Text = "70000")
-        Assert.Throws(Of OverflowException)(Sub() OnUi(Sub() Find(Of Button)("SaveButton", dialog).PerformClick()))
+        Assert.Equal("YOU MUST ENTER A PORT!", tryToSave("localhost", "abc"))
         Assert.Equal({"127.0.0.1", CStr(Port), ""}, {"IPAddress", "Port", "ErrorHandling"}.Select(Function(key) GetSetting("Torrador Chat", "settings", key)))
-        Assert.Equal(CShort(Port), MainForm.port)
+        Assert.Equal(Port, MainForm.port)
         Assert.Equal(0S, MainForm.errorHandling)
-        Open()
     End Sub
 
     <Fact>
