@@ -247,7 +247,7 @@ Public Class MainForm
                     fi.uCount = -1
                     fi.dwTimeout = 0
                 End If
-                Dim rtn As Integer = FlashWindowEx(fi)
+                FlashWindowEx(fi)
             End If
 
             ' be sure to refocus
@@ -262,9 +262,8 @@ Public Class MainForm
     Private Sub ProcessCommands(ByVal strMessage As String)
         Try
             Dim data As String() = strMessage.Split(" "c)
-            Dim str As String = data(0)
 
-            Select Case str
+            Select Case data(0)
                 Case "users"
                     LoadUsers(data(1))
                     OutMessageBox.Focus()
@@ -512,7 +511,7 @@ Public Class MainForm
             fi.uCount = -1
             ' A resource value equal to the default cursor blink rate
             fi.dwTimeout = 0
-            Dim rtn As Integer = FlashWindowEx(fi)
+            FlashWindowEx(fi)
             OutMessageBox.Focus()
         Catch excp As Exception
             MsgBox(excp.ToString, MsgBoxStyle.Information, "Torrador Chat")
