@@ -93,33 +93,33 @@ Public Class MainForm
         ' the reads from the server are handed to the window's thread, which needs its handle before an automatic login
         CreateHandle()
 
-        If GetSetting("Torrador Chat", "settings", "IPAddress").ToString <> "" Then
+        If GetSetting("Torrador Chat", "settings", "IPAddress") <> "" Then
             IPAddress = GetSetting("Torrador Chat", "settings", "IPAddress")
         End If
-        If GetSetting("Torrador Chat", "settings", "ErrorHandling").ToString <> "" Then
+        If GetSetting("Torrador Chat", "settings", "ErrorHandling") <> "" Then
             errorHandling = Int16.Parse(GetSetting("Torrador Chat", "settings", "ErrorHandling"))
         End If
-        If GetSetting("Torrador Chat", "settings", "Port").ToString <> "" Then
+        If GetSetting("Torrador Chat", "settings", "Port") <> "" Then
             port = Integer.Parse(GetSetting("Torrador Chat", "settings", "Port"))
         End If
-        If GetSetting("Torrador Chat", "settings", "Login").ToString <> "" Then
+        If GetSetting("Torrador Chat", "settings", "Login") <> "" Then
             LoginBox.Text = GetSetting("Torrador Chat", "settings", "Login")
         End If
 
-        If GetSetting("Torrador Chat", "settings", "Password").ToString <> "" Then
+        If GetSetting("Torrador Chat", "settings", "Password") <> "" Then
             PasswordBox.Text = UnprotectPassword(GetSetting("Torrador Chat", "settings", "Password"))
             LoginButton.Focus()
         End If
 
-        If GetSetting("Torrador Chat", "settings", "savelogin").ToString <> "" Then
+        If GetSetting("Torrador Chat", "settings", "savelogin") <> "" Then
             SaveLoginBox.CheckState = Int16.Parse(GetSetting("Torrador Chat", "settings", "savelogin"))
         End If
 
-        If GetSetting("Torrador Chat", "settings", "AutoLogin").ToString <> "" Then
+        If GetSetting("Torrador Chat", "settings", "AutoLogin") <> "" Then
             AutoLoginBox.CheckState = Int16.Parse(GetSetting("Torrador Chat", "settings", "AutoLogin"))
         End If
 
-        If GetSetting("Torrador Chat", "settings", "ShowFlash").ToString <> "" Then
+        If GetSetting("Torrador Chat", "settings", "ShowFlash") <> "" Then
             showFlash = Int16.Parse(GetSetting("Torrador Chat", "settings", "ShowFlash"))
         End If
 
@@ -150,7 +150,7 @@ Public Class MainForm
             ' and then re-check the ones that were checked before
 
             iX = 0
-            While userArray(iX).ToString <> ""
+            While userArray(iX) <> ""
 
                 Dim iPos As Integer = UsersBox.Items.Add(userArray(iX))
 
@@ -159,7 +159,7 @@ Public Class MainForm
                     For iY = 0 To checkedUsers.Length - 1
                         If checkedUsers(iY) = "" Then
                             Exit For
-                        ElseIf userArray(iX).ToString = checkedUsers(iY).ToString Then
+                        ElseIf userArray(iX) = checkedUsers(iY) Then
                             UsersBox.SetItemCheckState(iPos, 1)
                         End If
                     Next
@@ -200,7 +200,7 @@ Public Class MainForm
         Dim iX As Int16 = 2
         Try
 
-            Dim iToShow As String = data(1).ToString
+            Dim iToShow As String = data(1)
 
             Dim strMessage As String
             While iX < data.GetLength(0)
@@ -452,7 +452,7 @@ Public Class MainForm
 
     Private Sub passwordBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles PasswordBox.KeyPress
         Try
-            If (Convert.ToInt32(e.KeyChar) = 13) Then
+            If (e.KeyChar = ControlChars.Cr) Then
                 If connected Then Return
                 LogIn() 'Login button
                 e.Handled = True
@@ -467,7 +467,7 @@ Public Class MainForm
 
         Try
             'Pressing Enter will send
-            If (Convert.ToInt32(e.KeyChar) = 13) Then
+            If (e.KeyChar = ControlChars.Cr) Then
                 If OutMessageBox.Text = "" Then Return
                 Dim strUsers As String
                 Dim i As Short
@@ -584,7 +584,7 @@ Public Class MainForm
                     Return
                 End If
             Catch excp As Exception
-                MsgBox(excp.Message.ToString, MsgBoxStyle.Information, "Torrador Chat")
+                MsgBox(excp.Message, MsgBoxStyle.Information, "Torrador Chat")
             End Try
         End If
     End Sub 'SendButton Click

@@ -109,7 +109,7 @@ Public MustInherit Class ChatTest
     End Function
 
     Protected Shared Sub PressEnter(ByVal box As Control)
-        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs(ChrW(13))})
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs(ControlChars.Cr)})
     End Sub
 
     ' runs on the UI thread and waits for it; a message box that nobody closes fails the test

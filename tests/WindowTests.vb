@@ -12,7 +12,7 @@ Public Class WindowTests
         Assert.Equal({"&Options", "About", "Help"}, menus.Select(Function(item) item.Text))
         Assert.Equal({"&Settings", "&Exit"}, menus.First.MenuItems.Cast(Of MenuItem).Select(Function(item) item.Text))
         Assert.Equal("127.0.0.1", MainForm.IPAddress)
-        Assert.Equal(Port, CInt(MainForm.port))
+        Assert.Equal(Port, MainForm.port)
     End Sub
 
     ' Options > Settings
