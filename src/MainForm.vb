@@ -61,7 +61,7 @@ Public Class MainForm
             End If
         Next
         If procCounter > 1 Then
-            MsgBox("Torrador Chat is already running on this computer", 48, "Torrador Chat")
+            MsgBox("Torrador Chat is already running on this computer", MsgBoxStyle.Exclamation, "Torrador Chat")
             End
         End If
         ' Add menus
@@ -160,7 +160,7 @@ Public Class MainForm
                         If checkedUsers(iY) = "" Then
                             Exit For
                         ElseIf userArray(iX) = checkedUsers(iY) Then
-                            UsersBox.SetItemCheckState(iPos, 1)
+                            UsersBox.SetItemCheckState(iPos, CheckState.Checked)
                         End If
                     Next
                 End If
@@ -282,7 +282,7 @@ Public Class MainForm
                     ' clear the user listbox
                     UsersBox.Items.Clear()
                     UsersBox.Items.Add("You're not logged in")
-                    MsgBox("Invalid username or password", 48, "Torrador Chat")
+                    MsgBox("Invalid username or password", MsgBoxStyle.Exclamation, "Torrador Chat")
                     LoginBox.Focus()
             End Select
         Catch excp As Exception
@@ -393,11 +393,11 @@ Public Class MainForm
             If (LoginBox.Text <> "") And (PasswordBox.Text <> "") Then
                 ConnectToServer()
             Else
-                MsgBox("You must enter a username and password!", 48, "Torrador Chat")
+                MsgBox("You must enter a username and password!", MsgBoxStyle.Exclamation, "Torrador Chat")
                 LoginBox.Focus()
             End If
 
-            If SaveLoginBox.CheckState = 1 Then
+            If SaveLoginBox.CheckState = CheckState.Checked Then
                 SaveSetting("Torrador Chat", "settings", "Login", LoginBox.Text)
                 SaveSetting("Torrador Chat", "settings", "Password", ProtectPassword(PasswordBox.Text))
                 SaveSetting("Torrador Chat", "settings", "savelogin", SaveLoginBox.CheckState)
@@ -406,7 +406,7 @@ Public Class MainForm
                 SaveSetting("Torrador Chat", "settings", "Login", "")
                 SaveSetting("Torrador Chat", "settings", "Password", "")
                 SaveSetting("Torrador Chat", "settings", "savelogin", SaveLoginBox.CheckState)
-                AutoLoginBox.CheckState = 0
+                AutoLoginBox.CheckState = CheckState.Unchecked
                 SaveSetting("Torrador Chat", "settings", "AutoLogin", AutoLoginBox.CheckState)
             End If
 
@@ -434,7 +434,7 @@ Public Class MainForm
             UsersBox.Items.Clear()
             UsersBox.Items.Add("You're not logged in")
 
-            If SaveLoginBox.CheckState = 1 Then
+            If SaveLoginBox.CheckState = CheckState.Checked Then
                 SaveSetting("Torrador Chat", "settings", "Login", LoginBox.Text)
                 SaveSetting("Torrador Chat", "settings", "Password", ProtectPassword(PasswordBox.Text))
                 SaveSetting("Torrador Chat", "settings", "savelogin", SaveLoginBox.CheckState)
@@ -443,7 +443,7 @@ Public Class MainForm
                 SaveSetting("Torrador Chat", "settings", "Login", "")
                 SaveSetting("Torrador Chat", "settings", "Password", "")
                 SaveSetting("Torrador Chat", "settings", "savelogin", SaveLoginBox.CheckState)
-                SaveSetting("Torrador Chat", "settings", "AutoLogin", 0)
+                SaveSetting("Torrador Chat", "settings", "AutoLogin", CheckState.Unchecked)
             End If
         Catch excp As Exception
         End Try
@@ -490,7 +490,7 @@ Public Class MainForm
                     e.Handled = True
                 Else
                     e.Handled = True
-                    MsgBox("You don't have anyone selected to send this message to.", 64, "Torrador Chat")
+                    MsgBox("You don't have anyone selected to send this message to.", MsgBoxStyle.Information, "Torrador Chat")
                 End If
             End If
 
@@ -580,7 +580,7 @@ Public Class MainForm
                     OutMessageBox.Text = ""
                     OutMessageBox.Focus()
                 Else
-                    MsgBox("You don't have anyone selected to send this message to.", 64, "Torrador Chat")
+                    MsgBox("You don't have anyone selected to send this message to.", MsgBoxStyle.Information, "Torrador Chat")
                     Return
                 End If
             Catch excp As Exception
@@ -599,7 +599,7 @@ Public Class MainForm
     End Sub 'ClearButton Clicke
 
     Private Sub AutoLoginBox_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutoLoginBox.CheckedChanged
-        If AutoLoginBox.CheckState = 1 Then
+        If AutoLoginBox.CheckState = CheckState.Checked Then
             ' remember auto login preference only
 
             If connected Then
