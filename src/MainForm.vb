@@ -65,29 +65,29 @@ Public Class MainForm
             End
         End If
         ' Add menus
-        Dim miMenuItem1, miMenuItem2, miMenuItem3, miMenuItem4, miMenuItem5 As MenuItem
-        miMenuItem1 = New MenuItem
-        miMenuItem2 = New MenuItem
-        miMenuItem3 = New MenuItem
-        miMenuItem4 = New MenuItem
-        miMenuItem5 = New MenuItem
+        Dim miOptions, miSettings, miExit, miHelp, miAbout As MenuItem
+        miOptions = New MenuItem
+        miSettings = New MenuItem
+        miExit = New MenuItem
+        miHelp = New MenuItem
+        miAbout = New MenuItem
 
-        miMenuItem1.Text = "&Options"
-        miMenuItem2.Text = "&Settings"
-        miMenuItem3.Text = "&Exit"
-        miMenuItem4.Text = "Help"
-        miMenuItem5.Text = "About"
+        miOptions.Text = "&Options"
+        miSettings.Text = "&Settings"
+        miExit.Text = "&Exit"
+        miHelp.Text = "Help"
+        miAbout.Text = "About"
 
-        miMenuItem1.MenuItems.Add(miMenuItem2)
-        miMenuItem1.MenuItems.Add(miMenuItem3)
-        MainMenu1.MenuItems.Add(miMenuItem1)
-        MainMenu1.MenuItems.Add(miMenuItem5)
-        MainMenu1.MenuItems.Add(miMenuItem4)
+        miOptions.MenuItems.Add(miSettings)
+        miOptions.MenuItems.Add(miExit)
+        MainMenu1.MenuItems.Add(miOptions)
+        MainMenu1.MenuItems.Add(miAbout)
+        MainMenu1.MenuItems.Add(miHelp)
 
-        AddHandler miMenuItem2.Click, AddressOf SettingsMenu_Click
-        AddHandler miMenuItem3.Click, AddressOf ExitMenu_Click
-        AddHandler miMenuItem4.Click, AddressOf HelpMenu_Click
-        AddHandler miMenuItem5.Click, AddressOf AboutMenu_Click
+        AddHandler miSettings.Click, AddressOf SettingsMenu_Click
+        AddHandler miExit.Click, AddressOf ExitMenu_Click
+        AddHandler miHelp.Click, AddressOf HelpMenu_Click
+        AddHandler miAbout.Click, AddressOf AboutMenu_Click
 
         Me.Menu = MainMenu1
         ' the reads from the server are handed to the window's thread, which needs its handle before an automatic login
@@ -200,7 +200,7 @@ Public Class MainForm
         Dim iX As Int16 = 2
         Try
 
-            Dim iToShow As String = data(1)
+            Dim strFrom As String = data(1)
 
             Dim strMessage As String
             While iX < data.GetLength(0)
@@ -210,7 +210,7 @@ Public Class MainForm
 
             ' foreground and background colors for the message
             InMessageBox.SelectionColor = Color.Blue
-            InMessageBox.AppendText(iToShow & ": ")
+            InMessageBox.AppendText(strFrom & ": ")
             InMessageBox.Refresh()
             InMessageBox.SelectionColor = Color.Black
             InMessageBox.Refresh()
@@ -297,16 +297,16 @@ Public Class MainForm
         If Not connected Then Return
 
         Try
-            Dim toread As Integer = MainForm.client.GetStream.EndRead(ar)
+            Dim bytesRead As Integer = MainForm.client.GetStream.EndRead(ar)
 
             ' the window's controls are used on the thread that made them, not on this one
-            If toread < 1 Then
+            If bytesRead < 1 Then
                 Me.Invoke(New Action(Of String)(AddressOf ConnectionLost), "The connection to the server was lost")
                 Return
             End If
 
             ' a read may hold part of a message, or several
-            readText = readText & System.Text.Encoding.ASCII.GetString(readBuffer, 0, toread)
+            readText = readText & System.Text.Encoding.ASCII.GetString(readBuffer, 0, bytesRead)
             Dim iEnd As Integer = readText.IndexOf(vbCrLf)
             While iEnd >= 0
                 Dim line As String = readText.Substring(0, iEnd)
